@@ -85,7 +85,8 @@ Public Class ClExcelUnifier
             Finally
                 ' The COM reference is released even if Close throws, and book is cleared so
                 ' the next Execute opens a fresh workbook on the same Excel instance.
-                Marshal.ReleaseComObject(book)
+                If Marshal.IsComObject(book) Then _
+                    Marshal.ReleaseComObject(book)
                 book = Nothing
                 If a_HoldTimestamp Then _
                     File.SetLastWriteTime(a_XlsFilename, origTimestamp)
