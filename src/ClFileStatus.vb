@@ -13,7 +13,7 @@ Public Class ClFileStatus
 
         If System.IO.File.Exists(a_Filename) Then
             fileList.Add(a_Filename)
-        ElseIf System.IO.Directory.Exists(a_Filename) And _
+        ElseIf System.IO.Directory.Exists(a_Filename) AndAlso _
         Not ClFileStatus.IsHiddenFile(a_Filename) Then
             Dim objects As String()
             objects = System.IO.Directory.GetFileSystemEntries(a_Filename, "*", System.IO.SearchOption.TopDirectoryOnly)

@@ -214,7 +214,7 @@ Public Partial Class MainForm
     ''' <param name="sender">イベント発生元オブジェクト</param>
     ''' <param name="e">イベントデータ</param>
     Sub BtnClearNonTargetClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        For Each li As ListViewItem In Me.listView1.Items
+        For Each li As ListViewItem In New ArrayList(Me.listView1.Items)
             If li.SubItems(0).Text = "-" Then
                 Me.listView1.Items.Remove(li)
                 Me.fileList.Remove(li.SubItems(1).Text)
