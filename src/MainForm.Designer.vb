@@ -237,6 +237,7 @@ Partial Class MainForm
 		Me.txtPassword.Size = New System.Drawing.Size(100, 19)
 		Me.txtPassword.TabIndex = 12
 		Me.toolTip1.SetToolTip(Me.txtPassword, "Excelファイルを開く時のパスワードを指定します。")
+		AddHandler Me.txtPassword.TextChanged, AddressOf Me.ChkUseSamePwCheckedChanged
 		'
 		'lblPassword2
 		'

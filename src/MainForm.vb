@@ -334,7 +334,7 @@ Public Partial Class MainForm
     Sub ChkUseSamePwCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If Me.chkUseSamePw.Checked Then
             Me.txtPassword2.ReadOnly = True
-            ' Copies once when checked. Later edits to txtPassword are not mirrored.
+            ' Also runs on edits to txtPassword, so the copy follows the read password.
             Me.txtPassword2.Text = Me.txtPassword.Text
         Else
             Me.txtPassword2.ReadOnly = False

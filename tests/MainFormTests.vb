@@ -140,6 +140,8 @@ Public Class MainFormTests
             useSamePw.Checked = True
             Assert.Equal("read", pwSaving.Text)
             Assert.True(pwSaving.ReadOnly)
+            Find(Of TextBox)(form, "txtPassword").Text = "new"
+            Assert.Equal("new", pwSaving.Text)
             useSamePw.Checked = False
             Assert.False(pwSaving.ReadOnly)
         End Using
