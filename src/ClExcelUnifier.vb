@@ -81,7 +81,7 @@ Public Class ClExcelUnifier
             Return False
         Finally
             Try
-                book.Close()
+                book.Close(SaveChanges:=False)
             Finally
                 ' The COM reference is released even if Close throws, and book is cleared so
                 ' the next Execute opens a fresh workbook on the same Excel instance.

@@ -41,7 +41,10 @@ Public Class Workbook
         End If
     End Sub
 
-    Public Sub Close()
+    ''' <summary>
+    ''' Nothing is written here, as in Excel with SaveChanges False; there is no prompt to show.
+    ''' </summary>
+    Public Sub Close(Optional ByVal SaveChanges As Object = Nothing)
         Me.Book.Close()
         Me.app.ActiveWorkbook = Nothing
     End Sub
