@@ -63,13 +63,13 @@ Public Class ClExcelUnifier
         Dim origTimestamp As DateTime = File.GetLastWriteTime(a_XlsFilename)
 
         Try
-            For Each sheet As Excel.Worksheet In book.Sheets
+            For Each sheet As Excel.Worksheet In book.Worksheets
                 Call UnifySheet(sheet)
             Next
 
-            ' Selecting the first sheet last makes it the active sheet when the saved file is
-            ' reopened.
-            Dim sheet1 As Excel.Worksheet = CType(book.Sheets(1), Excel.Worksheet)
+            ' Selecting the first sheet, a worksheet or a chart sheet, last makes it the active
+            ' sheet when the saved file is reopened.
+            Dim sheet1 As Object = book.Sheets(1)
             sheet1.Select()
             ' Suppresses Excel's overwrite prompt, because SaveAs writes back to the path that
             ' is already open.

@@ -8,17 +8,28 @@ Imports OfficeOpenXml
 Public Class Workbook
     Private app As Application
     Private _Sheets As Sheets
+    Private _Worksheets As Sheets
     Friend Book As IWorkbook
 
     Friend Sub New(ByVal a_App As Application, ByVal a_Book As IWorkbook)
         Me.app = a_App
         Me.Book = a_Book
-        Me._Sheets = New Sheets(a_Book)
+        Me._Sheets = New Sheets(a_Book, False)
+        Me._Worksheets = New Sheets(a_Book, True)
     End Sub
 
     Public ReadOnly Property Sheets() As Sheets
         Get
             Return Me._Sheets
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The sheets without the chart sheets. Only For Each is called on it.
+    ''' </summary>
+    Public ReadOnly Property Worksheets() As Sheets
+        Get
+            Return Me._Worksheets
         End Get
     End Property
 
@@ -51,26 +62,33 @@ Public Class Workbook
 End Class
 
 ''' <summary>
-''' The sheets of a workbook, counted from 1 as in Excel.
+''' The sheets of a workbook, counted from 1 as in Excel: a Chart for a chart sheet, else a
+''' Worksheet.
 ''' </summary>
 Public Class Sheets
     Implements IEnumerable
     Private book As IWorkbook
+    Private onlyWorksheets As Boolean
 
-    Friend Sub New(ByVal a_Book As IWorkbook)
+    Friend Sub New(ByVal a_Book As IWorkbook, ByVal a_OnlyWorksheets As Boolean)
         Me.book = a_Book
+        Me.onlyWorksheets = a_OnlyWorksheets
     End Sub
 
-    Default Public ReadOnly Property Item(ByVal a_Index As Integer) As Worksheet
+    Default Public ReadOnly Property Item(ByVal a_Index As Integer) As Object
         Get
-            Return New Worksheet(Me.book, a_Index - 1)
+            Dim sheet As New Worksheet(Me.book, a_Index - 1)
+            If TypeOf Me.book.GetSheetAt(a_Index - 1) Is XSSFChartSheet Then _
+                Return New Chart(sheet)
+            Return sheet
         End Get
     End Property
 
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Dim list As New List(Of Worksheet)
+        Dim list As New List(Of Object)
         For i As Integer = 1 To Me.book.NumberOfSheets
-            list.Add(Me(i))
+            If Not (Me.onlyWorksheets AndAlso TypeOf Me(i) Is Chart) Then _
+                list.Add(Me(i))
         Next
         Return list.GetEnumerator()
     End Function

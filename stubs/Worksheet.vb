@@ -1,4 +1,5 @@
-' Stand-in for Microsoft Excel's interop assembly: a worksheet and a cell range, kept in NPOI.
+' Stand-in for Microsoft Excel's interop assembly: a worksheet, a chart sheet and a cell range,
+' kept in NPOI.
 Imports NPOI.SS.UserModel
 Imports NPOI.SS.Util
 
@@ -49,6 +50,21 @@ Public Class Worksheet
             Return New Range(Me.book.GetSheetAt(Me.index), a_Cell)
         End Get
     End Property
+End Class
+
+''' <summary>
+''' A chart sheet. Only Select is called on it.
+''' </summary>
+Public Class Chart
+    Private sheet As Worksheet
+
+    Friend Sub New(ByVal a_Sheet As Worksheet)
+        Me.sheet = a_Sheet
+    End Sub
+
+    Public Sub [Select]()
+        Me.sheet.Activate()
+    End Sub
 End Class
 
 Public Class Range

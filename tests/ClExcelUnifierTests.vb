@@ -3,6 +3,8 @@ Imports NPOI.HSSF.UserModel
 Imports NPOI.SS.UserModel
 Imports NPOI.SS.Util
 Imports NPOI.XSSF.UserModel
+Imports OfficeOpenXml
+Imports OfficeOpenXml.Drawing.Chart
 Imports Xunit
 
 ''' <summary>
@@ -90,6 +92,24 @@ Public Class ClExcelUnifierTests
         Assert.Equal("A1 A1 " & a_PageBreak & " 85", ViewOf(book.GetSheetAt(2)))
         Assert.True(book.IsSheetHidden(1))
         Assert.Equal("F21 C10 False 150", ViewOf(book.GetSheetAt(1)))
+    End Sub
+
+    <Fact>
+    Public Sub ExecuteUnifiesBooksWithChartSheets()
+        Dim filename As String = Path.Combine(Me.folder, "chart.xlsx")
+        Using package As New ExcelPackage(New FileInfo(filename))
+            package.Workbook.Worksheets.Add("S1").Cells("A1").Value = 1
+            package.Workbook.Worksheets.AddChart("C0", eChartType.ColumnClustered).Chart.Series.Add("S1!A1", "S1!A1")
+            package.Workbook.Worksheets.MoveToStart("C0")
+            package.Workbook.View.ActiveTab = 1
+            package.Save()
+        End Using
+
+        Assert.True(New ClExcelUnifier(85, True).Execute(filename, "", "", False))
+
+        Dim book As IWorkbook = Open(filename)
+        Assert.Equal(0, book.ActiveSheetIndex)
+        Assert.Equal("A1 A1 True 85", ViewOf(book.GetSheetAt(1)))
     End Sub
 
     <Fact>
