@@ -86,6 +86,8 @@ Public Partial Class MainForm
         Catch ex As Exception
             MsgBox("Microsoft®Excel®がインストールされているか確認してください。")
             Me.Cursor = Cursors.Default
+            Me.EnableCtrls()
+            Me.btnExecute.Enabled = True
             Return
         End Try
 

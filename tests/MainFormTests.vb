@@ -114,6 +114,28 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub ExecuteWithABadZoomGivesTheControlsBack()
+        Using form As New MainForm(), timer As New Timer() With {.Interval = 100}
+            ' Answers OK to each message box.
+            AddHandler timer.Tick, Sub()
+                                       For Each f As Form In Application.OpenForms
+                                           If Not TypeOf f Is MainForm Then f.AcceptButton.PerformClick() : Exit For
+                                       Next
+                                   End Sub
+            form.Show()
+            Drop(form, Me.MakeFile("a.xlsx"))
+            Find(Of ComboBox)(form, "cbZoom").Text = "x"
+            timer.Start()
+            form.BtnExecuteClick(Nothing, EventArgs.Empty)
+
+            Assert.True(Find(Of Button)(form, "btnExecute").Enabled)
+            Assert.True(Find(Of ComboBox)(form, "cbZoom").Enabled)
+            Assert.True(Find(Of ListView)(form, "listView1").Enabled)
+            Assert.Equal({"* a.xlsx 待機中"}, Rows(form))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SettingsAreSavedOnCloseAndLoadedOnStart()
         Using form As New MainForm()
             form.Show()
