@@ -119,17 +119,17 @@ Public Class ClExcelUnifier
     ''' </summary>
     Public Shared Function filenameToListViewItem(ByVal a_Filename As String) As ListViewItem
 
-        Dim a_ary() As String = Nothing
+        Dim subItems() As String = Nothing
         If Not ClFileStatus.IsExcelFile(a_Filename) Then
-            a_ary = {"-", a_Filename, "ExcelBook以外"}
+            subItems = {"-", a_Filename, "ExcelBook以外"}
         ElseIf ClFileStatus.IsHiddenFile(a_Filename) Then
-            a_ary = {"-", a_Filename, "隠しファイル"}
+            subItems = {"-", a_Filename, "隠しファイル"}
         ElseIf ClFileStatus.IsReadOnly(a_Filename) Then
-            a_ary = {"-", a_Filename, "読取専用ファイル"}
+            subItems = {"-", a_Filename, "読取専用ファイル"}
         Else
-            a_ary = {"*", a_Filename, "待機中"}
+            subItems = {"*", a_Filename, "待機中"}
         End If
-        Return New ListViewItem(a_ary)
+        Return New ListViewItem(subItems)
 
     End Function
 
