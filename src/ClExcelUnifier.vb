@@ -69,8 +69,7 @@ Public Class ClExcelUnifier
 
             ' Selecting the first sheet, a worksheet or a chart sheet, last makes it the active
             ' sheet when the saved file is reopened.
-            Dim sheet1 As Object = book.Sheets(1)
-            sheet1.Select()
+            book.Sheets(1).Select()
             ' Suppresses Excel's overwrite prompt, because SaveAs writes back to the path that
             ' is already open.
             xls.DisplayAlerts = False

@@ -9,8 +9,7 @@ Public Class ClSettingsProvider
         ' FileMode.Open throws if the file is missing, so a first run without settings must be
         ' handled by the caller.
         Using fs As New FileStream(filePath, FileMode.Open)
-            Dim obj As T = CType(s.Deserialize(fs), T)
-            Return obj
+            Return CType(s.Deserialize(fs), T)
         End Using
     End Function
 
