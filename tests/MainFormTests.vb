@@ -1,5 +1,3 @@
-Imports System.Xml.Linq
-Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
